@@ -121,6 +121,7 @@ Public Class mFrmMAKER_OUT
     Private Sub mfrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         gstrVER = "Ver " + Me.ProductVersion
+        gstrPGMID = mstrPGMID
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
 
@@ -1169,6 +1170,7 @@ Public Class mFrmMAKER_OUT
         intRtnCD = gobjCommDB.mintCSV_Write_Status                                    '*** 復帰コード（０＝ＯＫ／１＝キャンセル／２＝ＣＳＶファイル指定されずエラー）
 
         If intRtnCD = 0 Then
+            gstrIniCSV_WRITE_PATHLast = IO.Path.GetDirectoryName(strCSV_File_Name)
 
             CntFP.mcntFPstrMsg = "ＣＳＶ書出し中です。"
             CntFP.cntsubFP_Disp(5)
