@@ -294,6 +294,7 @@ Partial Class mFrmMAKER_OUT
         'cboinPnl1_F
         '
         Me.cboinPnl1_F.FormattingEnabled = True
+        Me.cboinPnl1_F.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboinPnl1_F.Location = New System.Drawing.Point(223, 3)
         Me.cboinPnl1_F.Name = "cboinPnl1_F"
         Me.cboinPnl1_F.Size = New System.Drawing.Size(20, 20)
@@ -303,6 +304,7 @@ Partial Class mFrmMAKER_OUT
         'cboinPnl1_T
         '
         Me.cboinPnl1_T.FormattingEnabled = True
+        Me.cboinPnl1_T.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboinPnl1_T.Location = New System.Drawing.Point(563, 3)
         Me.cboinPnl1_T.Name = "cboinPnl1_T"
         Me.cboinPnl1_T.Size = New System.Drawing.Size(20, 20)
