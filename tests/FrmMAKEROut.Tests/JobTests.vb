@@ -28,10 +28,12 @@ Public Class JobTests
         Assert.Equal("2", Ctl(Of TextBox)(frm, "txtinPnl1_F").Text)
         Assert.Equal("日産", Ctl(Of Label)(frm, "lblinPnl1_F").Text)
         Ctl(Of TextBox)(frm, "txtinPnl1_T").Text = "15"
-        Ctl(Of TextBox)(frm, "txtinPnl1_T").Focus()
-        Ctl(Of TextBox)(frm, "NnsTxtSearch").Focus()
+        Modal(Sub()
+                  Ctl(Of TextBox)(frm, "txtinPnl1_T").Focus()
+                  Ctl(Of TextBox)(frm, "NnsTxtSearch").Focus()
+              End Sub)
         Assert.Equal("ホンダ", Ctl(Of Label)(frm, "lblinPnl1_T").Text)
-        Panel(frm).cntFkey_Down_Chk(11)
+        Key(frm, 11)
         Assert.Equal({"0", "2", "15"}, Column(frm, 0))
     End Sub
 
@@ -41,7 +43,7 @@ Public Class JobTests
         Dim frm = Open()
         Ctl(Of RadioButton)(frm, "rdbPart").Checked = True
         Ctl(Of TextBox)(frm, "NnsTxtSearch").Text = "1"
-        Panel(frm).cntFkey_Down_Chk(11)
+        Key(frm, 11)
         Assert.Equal({"1", "15"}, Column(frm, 0))
     End Sub
 
@@ -51,7 +53,7 @@ Public Class JobTests
         Dim frm = Open()
         Ctl(Of RadioButton)(frm, "rdbNm").Checked = True
         Ctl(Of TextBox)(frm, "NnsTxtSearch").Text = "ホ"
-        Panel(frm).cntFkey_Down_Chk(11)
+        Key(frm, 11)
         Assert.Equal({"ホンダ"}, Column(frm, 1))
     End Sub
 
@@ -60,7 +62,8 @@ Public Class JobTests
         Makers()
         Dim frm = Open()
         Ctl(Of TextBox)(frm, "txtinPnl1_F").Text = "2"
-        Panel(frm).cntFkey_Down_Chk(3)
+        Ctl(Of TextBox)(frm, "txtinPnl1_T").Text = "2"
+        Key(frm, 3)
         Assert.False(Grid(frm).Visible)
         Assert.Equal("0", Ctl(Of TextBox)(frm, "txtinPnl1_F").Text)
         Assert.Equal("999999999", Ctl(Of TextBox)(frm, "txtinPnl1_T").Text)
@@ -72,7 +75,7 @@ Public Class JobTests
         Sql("INSERT INTO MAKER SELECT @k, g, 'メーカ' || g, 'ﾒｰｶ', 0 FROM generate_series(1, 50) g")
         Dim frm = Open()
         Dim intPages As Integer
-        Modal(Sub() Panel(frm).cntFkey_Down_Chk(5), other:=
+        Key(frm, 5, other:=
               Sub(f)
                   Dim ctl As New PreviewPrintController
                   Dim doc = All(f).OfType(Of PrintPreviewControl).Single().Document
@@ -90,12 +93,13 @@ Public Class JobTests
         Dim strOut = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim intBefore = If(Directory.Exists(strOut), Directory.GetFiles(strOut, "*.pdf").Length, 0)
         Dim frm = Open()
-        Modal(Sub() Panel(frm).cntFkey_Down_Chk(6))
+        Key(frm, 6)
         For i = 1 To 60
             If Directory.Exists(strOut) AndAlso Directory.GetFiles(strOut, "*.pdf").Length > intBefore Then Exit For
             Threading.Thread.Sleep(500)
         Next
         Threading.Thread.Sleep(1000)
+        Assert.Equal(intBefore + 1, Directory.GetFiles(strOut, "*.pdf").Length)
         Dim strPdf = New DirectoryInfo(strOut).GetFiles("*.pdf").OrderBy(Function(x) x.LastWriteTime).Last().FullName
         Assert.Contains("ホンダ", PdfText(strPdf))
     End Sub
@@ -105,7 +109,7 @@ Public Class JobTests
         Makers()
         Dim strPdf = Path.Combine(strDir, "out.pdf")
         Dim frm = Open()
-        Modal(Sub() Panel(frm).cntFkey_Down_Chk(7), strFile:=strPdf)
+        Key(frm, 7, strFile:=strPdf)
         Dim strText = PdfText(strPdf)
         Assert.Contains("ﾒｰｶｰ名", strText)
         Assert.True({"トヨタ", "日産", "ホンダ"}.All(Function(s) strText.Contains(s)))
@@ -117,12 +121,12 @@ Public Class JobTests
         Dim strCsv = Path.Combine(strDir, "sub", "out.csv")
         Directory.CreateDirectory(Path.GetDirectoryName(strCsv))
         Dim frm = Open()
-        Modal(Sub() Panel(frm).cntFkey_Down_Chk(8), strFile:=strCsv)
+        Key(frm, 8, strFile:=strCsv)
         Assert.Equal({"メーカマスター(MAKER)", "", "ﾒｰｶｰｺｰﾄﾞ, ﾒｰｶｰ名, カナ, 親ＣＤ", "0, ,ﾅｼ,0,", "1,トヨタ,ﾄﾖﾀ,0,", "2,日産,ﾆｯｻﾝ,0,", "15,ホンダ,ﾎﾝﾀﾞ,1,"},
                      File.ReadAllLines(strCsv, Text.Encoding.GetEncoding("Shift_JIS")))
         Assert.Contains("メーカマスタcsv出力", File.ReadAllText(Directory.GetFiles(strDir, "LOG*.txt").Single(), Text.Encoding.GetEncoding("Shift_JIS")))
         Assert.Equal("ＣＳＶ書出し終了しました。", Panel(frm).mcntFPstrMsg)
-        Modal(Sub() Panel(frm).cntFkey_Down_Chk(8))
+        Key(frm, 8)
         Assert.Equal(Path.GetDirectoryName(strCsv), gobjCommDB.mstrCSV_Write_Path)
     End Sub
 
@@ -131,7 +135,7 @@ Public Class JobTests
         Dim frm = Open()
         glngIni担当者 = 42
         gstrIniCSV_WRITE_PATHLast = "/var/tmp"
-        Panel(frm).cntFkey_Down_Chk(1)
+        Key(frm, 1)
         Assert.True(frm.IsDisposed)
         Assert.Equal("00042", Xml("Xml担当者"))
         Assert.Equal("/var/tmp", Xml("XmlCSV_WRITE_PATHLast"))

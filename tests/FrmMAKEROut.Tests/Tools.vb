@@ -76,6 +76,12 @@ Public MustInherit Class FormTest
         Return Ctl(Of cntFkeyPanel86.cntFkeyPanel86)(frm, "CntFP")
     End Function
 
+    ' A function key pressed on the form; returns the texts of the message boxes it shows.
+    Protected Shared Function Key(frm As Form, intKey As Integer, Optional reply As DialogResult = DialogResult.OK,
+                                  Optional strFile As String = Nothing, Optional other As Action(Of Form) = Nothing) As List(Of String)
+        Return Modal(Sub() Panel(frm).cntFkey_Down_Chk(intKey), reply, strFile, other)
+    End Function
+
     Protected Shared Function Grid(frm As Form) As DataGridView
         Return Ctl(Of DataGridView)(frm, "dgvBody")
     End Function
