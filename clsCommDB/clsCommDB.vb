@@ -30,6 +30,7 @@ Public Class clsCommDB
     Public mstrMsg_1 As String
 
     Private ReadOnly mxmlSerializer As New Xml.Serialization.XmlSerializer(GetType(clsXml初期設定))
+    Private mblnXml読込済 As Boolean
 
     '*** 開始処理：設定ファイルを読む（無い・読めない時は False）
     Public Function pfc共通開始(ByVal objForm As Object) As Boolean
@@ -38,20 +39,21 @@ Public Class clsCommDB
                 Xml初期設定 = CType(mxmlSerializer.Deserialize(stmXml), clsXml初期設定)
             End Using
         Catch ex As Exception
+            mblnXml読込済 = False
             Return False
         End Try
         mstrLOG_Path = Xml初期設定.XmlLOG_PATH
         mstrMs_Log = Xml初期設定.XmlLOG
+        mblnXml読込済 = True
         Return True
     End Function
 
-    '*** 終了処理：担当者・担当Level・最終ＣＳＶフォルダ等を設定ファイルへ書き戻す
+    '*** 終了処理：読めた設定（担当者・担当Level・最終ＣＳＶフォルダ等）を設定ファイルへ書き戻す
     Public Sub psb共通終了()
-        Dim strFile As String = Path.Combine(mstrPATH, mstrXML_FILE)
-        If Not File.Exists(strFile) Then
+        If Not mblnXml読込済 Then
             Exit Sub
         End If
-        Using stmXml As New FileStream(strFile, FileMode.Create)
+        Using stmXml As New FileStream(Path.Combine(mstrPATH, mstrXML_FILE), FileMode.Create)
             mxmlSerializer.Serialize(stmXml, Xml初期設定)
         End Using
     End Sub

@@ -18,7 +18,10 @@ Public Class RuleTests
         gobjMAKER.mobjcommDB.mstrMs_Log = Nothing
         Dim strText = File.ReadAllText(strXml)
         File.Delete(strXml)
-        Assert.Equal({"プログラム開始できませんでした。強制終了いたします。"}, Modal(Sub() Call New mFrmMAKER_OUT().Show()))
+        Dim frm As New mFrmMAKER_OUT
+        Assert.Equal({"プログラム開始できませんでした。強制終了いたします。"}, Modal(Sub() frm.Show()))
+        Key(frm, 1)
+        Assert.False(File.Exists(strXml))
         File.WriteAllText(strXml, strText.Replace("Port=5432", "Port=1"))
         Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, Modal(Sub() Call New mFrmMAKER_OUT().Show()))
     End Sub
