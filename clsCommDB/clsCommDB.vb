@@ -7,7 +7,7 @@ Imports Oracle.DataAccess.Client
 '' ***************************************************************************************************
 Public Class clsCommDB
 
-    Public Const mstrXML_FILE As String = "初期設定.xml"
+    Private Const mstrXML_FILE As String = "初期設定.xml"
 
     Public mstrPATH As String
     Public Xml初期設定 As New clsXml初期設定

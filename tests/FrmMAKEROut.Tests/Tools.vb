@@ -34,12 +34,6 @@ Public MustInherit Class FormTest
         Return XDocument.Load(strXml).Root.Element(strKey).Value
     End Function
 
-    Protected Sub SetXml(strKey As String, strValue As String)
-        Dim doc = XDocument.Load(strXml)
-        doc.Root.Element(strKey).Value = strValue
-        doc.Save(strXml)
-    End Sub
-
     Protected Sub Sql(strSQL As String, ParamArray prm() As Object)
         Using cnn As New NpgsqlConnection(strCnn), cmd As New NpgsqlCommand(strSQL, cnn)
             cnn.Open()
