@@ -48,7 +48,7 @@ Public Class clsCommDB
         Return True
     End Function
 
-    '*** 終了処理：読めた設定（担当者・担当Level・最終ＣＳＶフォルダ等）を設定ファイルへ書き戻す
+    '*** 終了処理：読めた設定（担当者・担当Level・最終ＣＳＶフォルダ等）を設定ファイルへ書き戻す（ＤＢ接続できなかった時は書き戻さない）
     Public Sub psb共通終了()
         If Not mblnXml読込済 Then
             Exit Sub
@@ -65,6 +65,7 @@ Public Class clsCommDB
             Return True
         Catch ex As Exception
             psbログ出力("pfcDBOpen," & ex.Message)
+            mblnXml読込済 = False
             Return False
         End Try
     End Function

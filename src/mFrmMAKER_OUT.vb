@@ -125,9 +125,11 @@ Public Class mFrmMAKER_OUT
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
 
-        ' If startup or the DB connection fails, Load returns early and skips mfrm_load_sub.
+        ' If startup or the DB connection fails, the form is closed and Load returns early,
+        ' skipping mfrm_load_sub.
         If gobjCommDB.pfc共通開始(Nothing) = False Then
             MsgBox("プログラム開始できませんでした。強制終了いたします。")
+            Me.Close()
             Exit Sub
         End If
 
@@ -136,6 +138,7 @@ Public Class mFrmMAKER_OUT
         If (mcnnMate.State = ConnectionState.Closed) Then
             If gobjCommDB.pfcDBOpen = False Then
                 MsgBox("データベースに接続できませんでした。強制終了いたします。")
+                Me.Close()
                 Exit Sub
             End If
             blnDBOpen = True
@@ -1305,8 +1308,9 @@ Public Class mFrmMAKER_OUT
 
     Public Sub subSETcob()         '********　2011/07/05 追加
 
-        ' Both combos are bound to the same DataTable on the same form, so they share one
-        ' CurrencyManager. Selecting in one moves the current row of the other.
+        ' Both combos are bound to the same DataTable. The To combo gets its own BindingContext,
+        ' so selecting in one does not move the current row of the other.
+        cboinPnl1_T.BindingContext = New BindingContext
         cboinPnl1_F.DataSource = gdtbMAKER
         cboinPnl1_T.DataSource = gdtbMAKER
 
@@ -1370,7 +1374,7 @@ Public Class mFrmMAKER_OUT
 
     Private Sub cboinPnl1_T_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_T.SelectionChangeCommitted
 
-        If sub範囲() = True Then
+        If sub範囲(gdtbMAKER.Rows(cboinPnl1_T.SelectedIndex)("CD")) = True Then
             Dim selectRow As DataRow = gdtbMAKER.Rows(cboinPnl1_T.SelectedIndex)
             txtinPnl1_T.Text = selectRow("CD")
             lblinPnl1_T.Text = selectRow("NM").ToString
@@ -1441,15 +1445,15 @@ Public Class mFrmMAKER_OUT
     ''' Returns True only when From ≤ To. When From &gt; To, the message is shown if it can be
     ''' fetched, and the function falls through with the default False.
     ''' </summary>
-    Private Function sub範囲() As Boolean
+    Private Function sub範囲(Optional ByVal strTO As String = Nothing) As Boolean
 
         Dim intFROM As Integer
         Dim intTO As Integer
 
-        ' The box text is converted to Integer implicitly under Option Strict Off. Non-numeric
-        ' text throws here.
-        intFROM = txtinPnl1_F.Text
-        intTO = txtinPnl1_T.Text
+        ' The To code is the one picked from the To list when given, else the To box text. An
+        ' empty From box counts as 0, as in the search.
+        intFROM = Val(txtinPnl1_F.Text)
+        intTO = If(strTO, txtinPnl1_T.Text)
 
         If intFROM > intTO Then
             If gobjCommDB.FncGET_MSG(16, 16) Then

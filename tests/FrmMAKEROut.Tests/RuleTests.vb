@@ -20,10 +20,12 @@ Public Class RuleTests
         File.Delete(strXml)
         Dim frm As New mFrmMAKER_OUT
         Assert.Equal({"プログラム開始できませんでした。強制終了いたします。"}, Modal(Sub() frm.Show()))
-        Key(frm, 1)
         Assert.False(File.Exists(strXml))
-        File.WriteAllText(strXml, strText.Replace("Port=5432", "Port=1"))
-        Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, Modal(Sub() Call New mFrmMAKER_OUT().Show()))
+        strText = strText.Replace("Port=5432", "Port=1")
+        File.WriteAllText(strXml, strText)
+        frm = New mFrmMAKER_OUT
+        Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, Modal(Sub() frm.Show()))
+        Assert.Equal(strText, File.ReadAllText(strXml))
     End Sub
 
     <Fact>
@@ -39,6 +41,10 @@ Public Class RuleTests
         txtT.Text = "2"
         Assert.Equal({"開始コードが終了コードより大きくなっています。"}, Modal(Sub() txtF.Focus()))
         Assert.Equal("", Ctl(Of Label)(frm, "lblinPnl1_T").Text)
+        txtF.Text = ""
+        txtT.Focus()
+        txtF.Focus()
+        Assert.Equal("日産", Ctl(Of Label)(frm, "lblinPnl1_T").Text)
     End Sub
 
     <Fact>
