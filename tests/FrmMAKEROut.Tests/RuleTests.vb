@@ -18,13 +18,11 @@ Public Class RuleTests
         gobjMAKER.mobjcommDB.mstrMs_Log = Nothing
         Dim strText = File.ReadAllText(strXml)
         File.Delete(strXml)
-        Dim frm As New mFrmMAKER_OUT
-        Assert.Equal({"プログラム開始できませんでした。強制終了いたします。"}, Modal(Sub() frm.Show()))
+        Assert.Equal({"プログラム開始できませんでした。強制終了いたします。"}, Modal(Sub() Call New mFrmMAKER_OUT().Show()))
         Assert.False(File.Exists(strXml))
         strText = strText.Replace("Port=5432", "Port=1")
         File.WriteAllText(strXml, strText)
-        frm = New mFrmMAKER_OUT
-        Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, Modal(Sub() frm.Show()))
+        Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, Modal(Sub() Call New mFrmMAKER_OUT().Show()))
         Assert.Equal(strText, File.ReadAllText(strXml))
     End Sub
 
