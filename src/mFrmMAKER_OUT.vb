@@ -689,7 +689,7 @@ Public Class mFrmMAKER_OUT
     ''**
     ''**
     '' ***************************************************************************************************
-    Private Sub rdbKana_CheckedChanged(ByVal sender As System.Object, _
+    Private Sub rdbNm_CheckedChanged(ByVal sender As System.Object, _
                                        ByVal e As System.EventArgs) Handles rdbNm.CheckedChanged
 
         Call pnlCd_Kana_Ctrl()
@@ -1072,7 +1072,7 @@ Public Class mFrmMAKER_OUT
 
     End Sub
 
-    Private Sub dgvSIRKRT_CellContentClick(ByVal sender As Object, _
+    Private Sub dgvBody_CellContentClick(ByVal sender As Object, _
                                            ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
         If e.ColumnIndex = 0 Then
 
@@ -1319,7 +1319,7 @@ Public Class mFrmMAKER_OUT
 
     End Sub
 
-    Private Sub cboinPnl1_F_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_F.SelectionChangeCommitted
+    Private Sub cboinPnl1_F_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_F.SelectionChangeCommitted
         ' SelectedIndex is used directly as a row index of gdtbMAKER. This relies on the combo
         ' list being in table order.
         Dim selectRow As DataRow = gdtbMAKER.Rows(cboinPnl1_F.SelectedIndex)
@@ -1346,7 +1346,7 @@ Public Class mFrmMAKER_OUT
         End With
     End Sub
 
-    Private Sub cboinPnl1_F_DropDownClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_F.DropDownClosed
+    Private Sub cboinPnl1_F_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_F.DropDownClosed
         With cboinPnl1_F
             .SetBounds(intSaveLeft, .Top, intSaveSize, .Height)
             .Refresh()
@@ -1356,10 +1356,9 @@ Public Class mFrmMAKER_OUT
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handles LostFocus, so the maker name is looked up once the user
-    ''' leaves the box. An empty box skips the lookup.
+    ''' The maker name is looked up once the user leaves the box. An empty box skips the lookup.
     ''' </summary>
-    Private Sub txtinPnl1_F_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtinPnl1_F.LostFocus
+    Private Sub txtinPnl1_F_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtinPnl1_F.LostFocus
         Dim strName As String = Nothing
         If txtinPnl1_F.Text = "" Then
             Exit Sub
@@ -1372,7 +1371,7 @@ Public Class mFrmMAKER_OUT
 
 #End Region
 
-    Private Sub cboinPnl1_T_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_T.SelectionChangeCommitted
+    Private Sub cboinPnl1_T_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_T.SelectionChangeCommitted
 
         If sub範囲(gdtbMAKER.Rows(cboinPnl1_T.SelectedIndex)("CD")) = True Then
             Dim selectRow As DataRow = gdtbMAKER.Rows(cboinPnl1_T.SelectedIndex)
@@ -1395,7 +1394,7 @@ Public Class mFrmMAKER_OUT
         End With
     End Sub
 
-    Private Sub cboinPnl1_T_DropDownClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_T.DropDownClosed
+    Private Sub cboinPnl1_T_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboinPnl1_T.DropDownClosed
         With cboinPnl1_T
             .SetBounds(intSaveLeft, .Top, intSaveSize, .Height)
             .Refresh()
@@ -1405,7 +1404,7 @@ Public Class mFrmMAKER_OUT
 
     End Sub
 
-    Private Sub txtinPnl1_T_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtinPnl1_T.LostFocus
+    Private Sub txtinPnl1_T_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtinPnl1_T.LostFocus
         Dim strName As String = Nothing
         If txtinPnl1_T.Text = "" Then
             Exit Sub
