@@ -945,13 +945,10 @@ Public Class mFrmMAKER_OUT
 
     Private Sub subDataGrid_Set_9()
         Dim inti As Integer
-        Dim mintAGE As Integer
-        Dim lngBMnCnt0 As Long
+        Dim intCol As Integer
+        Dim lngItem As Long
 
-        Dim txtCol As New DataGridViewTextBoxColumn
-        Dim btncol As DataGridViewButtonColumn
-        Dim strHENKOUUUUU As String
-        btncol = New DataGridViewButtonColumn
+        Dim txtCol As DataGridViewTextBoxColumn
 
 
         ' The default header names load only when the caller supplied none for the code column.
@@ -965,17 +962,17 @@ Public Class mFrmMAKER_OUT
             dgvBody.Columns.RemoveAt(inti)
         Next
 
-        mintAGE = 0
+        intCol = 0
 
         '***** コントロール定義
 
         txtCol = Nothing
 
-        For lngBMnCnt0 = 2 To 5
+        For lngItem = 2 To 5
 
-            If mbln有効(lngBMnCnt0) = True Then
+            If mbln有効(lngItem) = True Then
 
-                Select Case lngBMnCnt0
+                Select Case lngItem
 
                     Case 2 '*** コード
 
@@ -985,8 +982,7 @@ Public Class mFrmMAKER_OUT
                         txtCol.SortMode = DataGridViewColumnSortMode.Automatic
                         txtCol.Width = 100
                         txtCol.HeaderText = mudtItemNM(2)           'ヘッダー
-                        strHENKOUUUUU = txtCol.HeaderText & " *"
-                        txtCol.HeaderText = strHENKOUUUUU
+                        txtCol.HeaderText = txtCol.HeaderText & " *"
                         txtCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
                     Case 3 '*** 名前
@@ -996,8 +992,7 @@ Public Class mFrmMAKER_OUT
                         txtCol.SortMode = DataGridViewColumnSortMode.Automatic
                         txtCol.Width = 200
                         txtCol.HeaderText = mudtItemNM(3)           'ヘッダー
-                        strHENKOUUUUU = txtCol.HeaderText & " *"
-                        txtCol.HeaderText = strHENKOUUUUU
+                        txtCol.HeaderText = txtCol.HeaderText & " *"
                         txtCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
                     Case 4 '*** カナ
@@ -1008,29 +1003,27 @@ Public Class mFrmMAKER_OUT
                         txtCol.Width = 360
                         txtCol.HeaderText = "メーカ名（カナ）＊"                'ヘッダー
                         txtCol.HeaderText = mudtItemNM(4)           'ヘッダー
-                        strHENKOUUUUU = txtCol.HeaderText & " *"
-                        txtCol.HeaderText = strHENKOUUUUU
+                        txtCol.HeaderText = txtCol.HeaderText & " *"
                         txtCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-                    Case 5 '*** CD
+                    Case 5 '*** 親ＣＤ
                         txtCol = New DataGridViewTextBoxColumn
                         txtCol.Name = "OYACD"                      'TEXT用カラム
                         txtCol.DataPropertyName = "OYACD"          'フィールド名　SQL句：AS文に合わせる'/*KEY*/
                         txtCol.SortMode = DataGridViewColumnSortMode.Automatic
                         txtCol.Width = 100
                         txtCol.HeaderText = mudtItemNM(5)           'ヘッダー
-                        strHENKOUUUUU = txtCol.HeaderText & " *"
-                        txtCol.HeaderText = strHENKOUUUUU
+                        txtCol.HeaderText = txtCol.HeaderText & " *"
                         txtCol.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End Select
 
-                ' mintAGE counts the columns inserted so far, so the grid keeps the same order as
+                ' intCol counts the columns inserted so far, so the grid keeps the same order as
                 ' the SELECT list.
-                dgvBody.Columns.Insert(mintAGE, CType(txtCol, DataGridViewTextBoxColumn))
+                dgvBody.Columns.Insert(intCol, txtCol)
 
                 txtCol = Nothing
 
-                mintAGE = mintAGE + 1
+                intCol = intCol + 1
 
             End If
         Next
