@@ -480,7 +480,7 @@ Public Class mFrmMAKER_OUT
             Case FＰＤＦ
                 CntFP.mcntFPstrMsg = "ＰＤＦ書出し中です。"
                 CntFP.cntsubFP_Disp(5)
-                Dim intRtnCD As Integer = subPDFFile_Out()
+                Dim intRtnCD As Integer = fncPDFFile_Out()
 
                 ' The print form opens only after a PDF file name was accepted with status 0.
                 If intRtnCD = 0 Then
@@ -1107,7 +1107,7 @@ Public Class mFrmMAKER_OUT
     ''**
     ''**
     '' ***************************************************************************************************
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         Dim intRtnCD As Integer
 
