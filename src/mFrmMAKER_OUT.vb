@@ -430,10 +430,10 @@ Public Class mFrmMAKER_OUT
     Private Sub mfrm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         '_      F1      F2      F3      F4      F5      F6      F7      F8      F9     F10     F11     F12　      
         '       112     113     114     115     116     117     118     119     120     121     122     123
-        If e.KeyCode >= 112 And e.KeyCode <= 135 Then
-            ' F1 through F24 are key codes 112 through 135, so subtracting 111 gives function
+        If e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F24 Then
+            ' F1 through F24 are consecutive key codes, so counting from F1 gives function
             ' numbers 1 through 24. These match the F constants and the Fkey indices.
-            CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
+            CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
         End If
 
     End Sub
