@@ -966,8 +966,6 @@ Public Class mFrmMAKER_OUT
 
         '***** コントロール定義
 
-        txtCol = Nothing
-
         For lngItem = 2 To 5
 
             If mbln有効(lngItem) = True Then
